@@ -66,7 +66,7 @@ Module XMLEdit2
             ' XElement.ToString writes no XML declaration, so one is prepended, followed here by
             ' two blank lines.
             XMLString = "<?xml version=" & Chr(34) & "1.0" & Chr(34) & " encoding=" & Chr(34) & "utf-8" & Chr(34) & "?>" & vbCrLf & vbCrLf & layouts.ToString
-            zip.UpdateEntry(XMLBestand, "", XMLString)
+            zip.UpdateEntry(XMLBestand, XMLString, New UTF8Encoding(False))
             ' Example: Skin.zip gets Skin_bup.dat in the same folder.
             Dim strzip As String = Path.GetDirectoryName(regsettings.ZipToUpdate) & Path.DirectorySeparatorChar & Path.GetFileNameWithoutExtension(regsettings.ZipToUpdate) & "_bup.dat"
 
@@ -101,7 +101,7 @@ Module XMLEdit2
             ' Unlike ZipBestandOpslaan, the declaration is followed directly by the root element.
             ' XML2String receives the exact text written.
             XML2String = "<?xml version=" & Chr(34) & "1.0" & Chr(34) & " encoding=" & Chr(34) & "utf-8" & Chr(34) & "?>" & layouts.ToString
-            zip.UpdateEntry(XML2Best, "", XML2String)
+            zip.UpdateEntry(XML2Best, XML2String, New UTF8Encoding(False))
             Dim strzip As String = Path.GetDirectoryName(regsettings.ZipToUpdate) & Path.DirectorySeparatorChar & Path.GetFileNameWithoutExtension(regsettings.ZipToUpdate) & "_bup.dat"
 
             If File.Exists(strzip) = False Then
@@ -1009,7 +1009,7 @@ Module XMLEdit2
                     If sett = True Then
                         UIMenu.@Dialog = Lockscreen1
                         zip.Password = password
-                        zip.UpdateEntry("Lockscreen.xml", "", "<?xml version=" & Chr(34) & "1.0" & Chr(34) & " encoding=" & Chr(34) & "utf-8" & Chr(34) & "?>" & Layouts.ToString)
+                        zip.UpdateEntry("Lockscreen.xml", "<?xml version=" & Chr(34) & "1.0" & Chr(34) & " encoding=" & Chr(34) & "utf-8" & Chr(34) & "?>" & Layouts.ToString, New UTF8Encoding(False))
                     Else
                         Lockscreen1 = UIMenu.@Dialog
                     End If
@@ -1025,7 +1025,7 @@ Module XMLEdit2
                     If sett = True Then
                         UIMenu.@Dialog = Lockscreen2
                         zip.Password = password
-                        zip.UpdateEntry("Lockscreen2.xml", "", "<?xml version=" & Chr(34) & "1.0" & Chr(34) & " encoding=" & Chr(34) & "utf-8" & Chr(34) & "?>" & Layouts.ToString)
+                        zip.UpdateEntry("Lockscreen2.xml", "<?xml version=" & Chr(34) & "1.0" & Chr(34) & " encoding=" & Chr(34) & "utf-8" & Chr(34) & "?>" & Layouts.ToString, New UTF8Encoding(False))
                     Else
                         Lockscreen2 = UIMenu.@Dialog
                     End If

@@ -16,8 +16,8 @@ Module XMLEdit2
     Public Lockscreen1 As String = ""
     Public Lockscreen2 As String = ""
     Public EenMenuBar As Boolean = True
-    Public FolderMut1 As String
-    Public FolderMut2 As String
+    Public FolderMut1 As String = "Add folder: off"
+    Public FolderMut2 As String = "Add folder: on"
     Public MenuBar11 As String
     Public MenuBar12 As String
     Public MenuBar21 As String

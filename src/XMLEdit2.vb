@@ -323,7 +323,7 @@ Module XMLEdit2
             Dim schermnr As String
             Dim i, y1, z As Integer
             For Each UITB As XElement In filteredGrps1
-                schermnr = UITB.Parent.@Name
+                schermnr = UITB.Parent.Parent.Parent.@Name
                 Select Case schermnr
                     Case "320x240"
                         i = 1

@@ -61,9 +61,9 @@ Module regsettings
 
     'Add Layout
     Public Sub ExtraLayouts(ByVal Naam As String)
-        ' These names are compared case-sensitively, while the key below is written uppercased
-        ' with a colon prefix.
-        If Naam <> "HOME" And Naam <> "HOME2" And Naam <> "LAUNCHER" Then
+        ' These names are compared uppercased, as the key below is written uppercased with a colon
+        ' prefix.
+        If Naam.ToUpper() <> "HOME" And Naam.ToUpper() <> "HOME2" And Naam.ToUpper() <> "LAUNCHER" Then
             Const sleutel As String = "Software\\Spb Software House 2\\Spb Mobile Shell\\NowScreen\\Layouts"
             Dim LayOutKey As RegistryKey = Registry.LocalMachine.OpenSubKey(sleutel, True)
             LayOutKey.CreateSubKey(":" & Naam.ToUpper())

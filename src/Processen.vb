@@ -5,8 +5,8 @@ Module Processen
     Public MenuLauncherProces As New System.Diagnostics.Process()
 
     ''' <summary>
-    ''' Stops the launcher with "-stop", waits up to 10000 polls for it to exit, then starts it
-    ''' again and waits for it to respond.
+    ''' Stops the launcher with "-stop", waits up to 10000 polls of a millisecond for it to exit,
+    ''' then starts it again and waits for it to respond. A failure is shown in a message box.
     ''' </summary>
     Public Sub Restart(ByVal SPBMenuLauncher As Object)
         Cursor.Current = Cursors.WaitCursor
@@ -26,7 +26,7 @@ Module Processen
             ShellExtension.Refresh()
 
             ' ProgressBar1.Value takes the poll count directly, so it can reach up to 10000.
-            While (myProcess.HasExited = False)
+            While (myProcess.WaitForExit(1) = False)
 
                 i += 1
                 If (i > 10000) Then
@@ -60,12 +60,14 @@ Module Processen
                     Testending = myProcess.Responding.ToString()
                 End If
             End While
-            ShellExtension.ProgressBar1.Visible = False
-            ShellExtension.Button43.Visible = True
+            myProcess.Dispose()
 
         Catch ex As System.Exception
             Console.Error.WriteLine("Exception: {0}", ex.ToString())
+            MessageBox.Show(ex.Message, "Restart")
         End Try
+        ShellExtension.ProgressBar1.Visible = False
+        ShellExtension.Button43.Visible = True
         Cursor.Current = Cursors.Default
     End Sub
 End Module

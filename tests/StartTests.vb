@@ -15,7 +15,28 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub RestartStopsThenStartsTheLauncher()
+    Public Sub RestartStopsThenStartsTheLauncherOrSaysItCannot()
+        ' Without the launcher a message box tells so; a timer reads its caption and closes it.
+        Dim launcher As String = Path.Combine(Install, "MenuLauncher.exe")
+        Dim shown As String = Nothing
+        Dim closer As New System.Windows.Forms.Timer With {.Interval = 200, .Enabled = True}
+        AddHandler closer.Tick, Sub()
+                                    For Each box In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).Where(Function(f) f IsNot Window).ToList()
+                                        shown = box.Text
+                                        box.Close()
+                                    Next
+                                End Sub
+        File.Move(launcher, launcher & ".away")
+        Try
+            Window.Button43.PerformClick()
+        Finally
+            File.Move(launcher & ".away", launcher)
+            closer.Dispose()
+        End Try
+        Assert.Equal("Restart", shown)
+        Assert.True(Window.Button43.Visible)
+
+        ' The stand-in takes five seconds to stop; the launcher starts again only after that.
         Window.Button43.PerformClick()
         Dim log As String = Path.Combine(Install, "launcher.log")
         Dim waited As Integer = 0

@@ -37,7 +37,8 @@ Module regsettings
         ' becomes "3".
         aantal = CarousKey.SubKeyCount.ToString()
         'first create the new key
-        CarousKey.CreateSubKey(aantal)
+        CarousKey.CreateSubKey(aantal).Close()
+        CarousKey.Close()
 
         CarousKey = Registry.LocalMachine.OpenSubKey(sleutel & "\\" & aantal, True)
         CarousKey.SetValue("ManageFavs", "0", RegistryValueKind.DWord)                  'DWORD waarde 
@@ -66,7 +67,8 @@ Module regsettings
         If Naam.ToUpper() <> "HOME" And Naam.ToUpper() <> "HOME2" And Naam.ToUpper() <> "LAUNCHER" Then
             Const sleutel As String = "Software\\Spb Software House 2\\Spb Mobile Shell\\NowScreen\\Layouts"
             Dim LayOutKey As RegistryKey = Registry.LocalMachine.OpenSubKey(sleutel, True)
-            LayOutKey.CreateSubKey(":" & Naam.ToUpper())
+            LayOutKey.CreateSubKey(":" & Naam.ToUpper()).Close()
+            LayOutKey.Close()
 
             LayOutKey = Registry.LocalMachine.OpenSubKey(sleutel & "\\:" & Naam.ToUpper(), True)
             LayOutKey.SetValue("Default", Naam, RegistryValueKind.String)  
@@ -87,16 +89,19 @@ Module regsettings
         If ADD = "0" Then
             RootKey.SetValue("Add", "1", RegistryValueKind.DWord)
             For Each A As String In subkeynames
+                RootKey.Close()
                 RootKey = Registry.LocalMachine.OpenSubKey("Software\\Spb Software House 2\\Spb Mobile Shell\\Menu\\Root\\" & A & "\\", True)
                 RootKey.SetValue("Add", "1", RegistryValueKind.DWord)
                 Dim subfoldernamen As String() = RootKey.GetSubKeyNames
                 For Each B As String In subfoldernamen
                     If B <> "" Then
+                        RootKey.Close()
                         RootKey = Registry.LocalMachine.OpenSubKey("Software\\Spb Software House 2\\Spb Mobile Shell\\Menu\\Root\\" & A & "\\" & B & "\\", True)
                         RootKey.SetValue("Add", "1", RegistryValueKind.DWord)
                     End If
                 Next
             Next
+            RootKey.Close()
             ' Which XMLEdit2 value comes back tells the caller whether the flags were set
             ' (FolderMut2) or removed (FolderMut1).
             Return XMLEdit2.FolderMut2
@@ -105,16 +110,19 @@ Module regsettings
             RootKey.DeleteValue("Add", False)
 
             For Each A As String In subkeynames
+                RootKey.Close()
                 RootKey = Registry.LocalMachine.OpenSubKey("Software\\Spb Software House 2\\Spb Mobile Shell\\Menu\\Root\\" & A & "\\", True)
                 RootKey.DeleteValue("Add", False)
                 Dim subfoldernamen As String() = RootKey.GetSubKeyNames
                 For Each B As String In subfoldernamen
                     If B <> "" Then
+                        RootKey.Close()
                         RootKey = Registry.LocalMachine.OpenSubKey("Software\\Spb Software House 2\\Spb Mobile Shell\\Menu\\Root\\" & A & "\\" & B & "\\", True)
                         RootKey.DeleteValue("Add", False)
                     End If
                 Next
             Next
+            RootKey.Close()
             Return XMLEdit2.FolderMut1
         End If
     End Function
@@ -131,12 +139,12 @@ Module regsettings
     Public Sub MSContacts(ByRef waarde As String)
         Dim LayOutKey As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\\Microsoft\\Shell\\Rai\\:MSCONTACTS", True)
         ' Only this exact value is stored as a colon-prefixed name. Anything else becomes a
-        ' MenuLauncher command, e.g. "abc" gives "\Programmabestanden\Spb Mobile
-        ' Shell\MenuLauncher.exe" -cmd:"dlg|:abc".
+        ' MenuLauncher command, e.g. "abc" gives "<InstallDir>\MenuLauncher.exe"
+        ' -cmd:"dlg|:abc".
         If waarde = "MSPOUTLOOK contacts" Then
             LayOutKey.SetValue("1", ":" & waarde, RegistryValueKind.String)
         Else
-            LayOutKey.SetValue("1", """\Programmabestanden\Spb Mobile Shell\MenuLauncher.exe"" -cmd:""dlg|:" & waarde & """", RegistryValueKind.String)
+            LayOutKey.SetValue("1", """" & SPBMenuLauncher & """ -cmd:""dlg|:" & waarde & """", RegistryValueKind.String)
         End If
         LayOutKey.Close()
     End Sub

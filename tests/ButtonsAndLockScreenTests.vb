@@ -97,7 +97,7 @@ Public Class ButtonsAndLockScreenTests
         Window.TabControl1.SelectedIndex = 3
         Window.ComboBox2.Text = "abc"
         Window.Button5.PerformClick()
-        Assert.Equal("""\Programmabestanden\Spb Mobile Shell\MenuLauncher.exe"" -cmd:""dlg|:abc""", contacts())
+        Assert.Equal("""" & Install & "\MenuLauncher.exe"" -cmd:""dlg|:abc""", contacts())
         Window.ComboBox2.SelectedIndex = 0
         Window.Button5.PerformClick()
         Assert.Equal(":MSPOUTLOOK contacts", contacts())

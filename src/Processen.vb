@@ -1,5 +1,4 @@
 Imports System.Windows.Forms
-Imports Microsoft.Win32
 
 Module Processen
     Public MenuLauncherProces As New System.Diagnostics.Process()

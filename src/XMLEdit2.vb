@@ -1,7 +1,6 @@
 Imports System.IO
 Imports System.Text
 Imports Ionic.Zip
-Imports Ionic.Zlib
 Module XMLEdit2
 
     Public XMLString As String

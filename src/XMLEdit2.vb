@@ -375,12 +375,12 @@ Module XMLEdit2
         Dim [Class] As XName = ns + "Class"
         Dim Skin As XName = ns + "Skin"
         Dim DoubleSkin As XName = ns + "DoubleSkin"
-        Dim Rect As XName = ns + "BoundRect"
+        Dim BoundRect As XName = ns + "BoundRect"
         Dim X As XName = ns + "X"
         Dim y As XName = ns + "Y"
         Dim W As XName = ns + "Width"
         Dim H As XName = ns + "Height"
-        Dim skin3 As XName = ns + "MiddleSkin"
+        Dim MiddleSkin As XName = ns + "MiddleSkin"
 
         Cursor.Current = Cursors.WaitCursor
         ZipBestandOpenen()
@@ -411,7 +411,7 @@ Module XMLEdit2
                                                                         New XAttribute([Class], "Spb.LSP.RecycleBin"),
                                                                         New XAttribute(Skin, "qp_bkg_now"),
                                                                         New XAttribute(DoubleSkin, "vp_bkg_now"),
-                                                                        New XElement(Rect, New XAttribute(X, "45"),
+                                                                        New XElement(BoundRect, New XAttribute(X, "45"),
                                                                                         New XAttribute(y, "0"),
                                                                                         New XAttribute(W, "150"),
                                                                                         New XAttribute(H, "50"))))
@@ -428,7 +428,7 @@ Module XMLEdit2
                                                                         New XAttribute([Class], "Spb.LSP.RecycleBin"),
                                                                         New XAttribute(Skin, "ql_bkg_now"),
                                                                         New XAttribute(DoubleSkin, "vl_bkg_now"),
-                                                                        New XElement(Rect, New XAttribute(X, "0"),
+                                                                        New XElement(BoundRect, New XAttribute(X, "0"),
                                                                                         New XAttribute(y, "57"),
                                                                                         New XAttribute(W, "50"),
                                                                                         New XAttribute(H, "100"))))
@@ -445,9 +445,9 @@ Module XMLEdit2
                 Btn.AddAfterSelf(New XElement(plugin, New XAttribute(Name, "RecycleBin"),
                                                                     New XAttribute([Class], "Spb.LSP.RecycleBin"),
                                                                     New XAttribute(Skin, "qs_bkg_now"),
-                                                                    New XAttribute(skin3, "ms_bkg_now"),
+                                                                    New XAttribute(MiddleSkin, "ms_bkg_now"),
                                                                     New XAttribute(DoubleSkin, "vs_bkg_now"),
-                                                                    New XElement(Rect, New XAttribute(X, "60"),
+                                                                    New XElement(BoundRect, New XAttribute(X, "60"),
                                                                                     New XAttribute(y, "0"),
                                                                                     New XAttribute(W, "120"),
                                                                                     New XAttribute(H, "40"))))
@@ -471,8 +471,7 @@ Module XMLEdit2
         Dim plugin As XName = ns + "Plugin"
         Dim Name As XName = ns + "Name"
         Dim Str As XName = ns + "String"
-        ' This XName is the Value attribute despite the variable name.
-        Dim Int As XName = ns + "Value"
+        Dim Value As XName = ns + "Value"
         Dim XML2String As String = ""
         Dim XML2Best As String = "MenuBarContacts.xml"
         Call Zip2Openen(XML2Best, XML2String)
@@ -498,11 +497,11 @@ Module XMLEdit2
                 Select waarde
             For Each Favorites As XElement In filteredGrps1.ToList()
                 Favorites.AddAfterSelf(New XElement(Str, New XAttribute(Name, "OpenL"),
-                                                                        New XAttribute(Int, ":CALLLOG")))
+                                                                        New XAttribute(Value, ":CALLLOG")))
                 ' OpenR is inserted second, directly after Open, so the order becomes Open, OpenR,
                 ' OpenL.
                 Favorites.AddAfterSelf(New XElement(Str, New XAttribute(Name, "OpenR"),
-                                                                        New XAttribute(Int, ":CONTACTS")))
+                                                                        New XAttribute(Value, ":CONTACTS")))
             Next
         End If
         Call Zip2Opslaan(Layouts, XML2Best, XML2String)
@@ -880,10 +879,10 @@ Module XMLEdit2
     ''' <summary>
     ''' Returns the whole entry decoded as UTF-8. The entry's password must already be set.
     ''' </summary>
-    Private Function ExtractToString(ZIPFile As ZipEntry) As String
+    Private Function ExtractToString(zFile As ZipEntry) As String
         Dim outputStream As Stream = New MemoryStream()
-        ZIPFile.Extract(outputStream)
-        Using sr As CrcCalculatorStream = ZIPFile.OpenReader()
+        zFile.Extract(outputStream)
+        Using sr As CrcCalculatorStream = zFile.OpenReader()
             ' The buffer is sized to the entry's uncompressed length. Example: 1200 bytes gives a
             ' 1200-byte buffer.
             Dim bufferSize As Integer = CInt(sr.Length - 1) + 1

@@ -7,7 +7,7 @@ Module Processen
     ''' Stops the launcher with "-stop", waits up to 10000 polls of a millisecond for it to exit,
     ''' then starts it again and waits for it to respond. A failure is shown in a message box.
     ''' </summary>
-    Public Sub Restart(ByVal SPBMenuLauncher As Object)
+    Public Sub Restart(ByVal SPBMenuLauncher As String)
         Cursor.Current = Cursors.WaitCursor
         Try
             Dim myProcess As New System.Diagnostics.Process()

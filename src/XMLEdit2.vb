@@ -47,8 +47,8 @@ Module XMLEdit2
                 Dim zFile As ZipEntry = zip(XMLBestand)
                 ' Only the in-memory entry is renamed. The archive is never saved here, so the
                 ' file itself does not change.
-                zFile.FileName() = Path.GetFileName(zFile.FileName)
-                zFile.Password() = password
+                zFile.FileName = Path.GetFileName(zFile.FileName)
+                zFile.Password = password
                 XMLString = ExtractToString(zFile)
             End Using
         End If
@@ -64,7 +64,7 @@ Module XMLEdit2
             zip.Password = password
             ' XElement.ToString writes no XML declaration, so one is prepended, followed here by
             ' two blank lines.
-            XMLString = "<?xml version=" & Chr(34) & "1.0" & Chr(34) & " encoding=" & Chr(34) & "utf-8" & Chr(34) & "?>" & vbCrLf & vbCrLf & layouts.ToString
+            XMLString = "<?xml version=""1.0"" encoding=""utf-8""?>" & vbCrLf & vbCrLf & layouts.ToString
             zip.UpdateEntry(XMLBestand, XMLString, New UTF8Encoding(False))
             ' Example: Skin.zip gets Skin_bup.dat in the same folder.
             Dim strzip As String = Path.GetDirectoryName(regsettings.ZipToUpdate) & Path.DirectorySeparatorChar & Path.GetFileNameWithoutExtension(regsettings.ZipToUpdate) & "_bup.dat"
@@ -87,8 +87,8 @@ Module XMLEdit2
         If File.Exists(regsettings.ZipToUpdate) Then
             Using zip As ZipFile = ZipFile.Read(regsettings.ZipToUpdate)
                 Dim zFile As ZipEntry = zip(XML2Best)
-                zFile.FileName() = Path.GetFileName(zFile.FileName)
-                zFile.Password() = password
+                zFile.FileName = Path.GetFileName(zFile.FileName)
+                zFile.Password = password
                 XML2String = ExtractToString(zFile)
             End Using
         End If
@@ -99,7 +99,7 @@ Module XMLEdit2
             zip.Password = password
             ' Unlike ZipBestandOpslaan, the declaration is followed directly by the root element.
             ' XML2String receives the exact text written.
-            XML2String = "<?xml version=" & Chr(34) & "1.0" & Chr(34) & " encoding=" & Chr(34) & "utf-8" & Chr(34) & "?>" & layouts.ToString
+            XML2String = "<?xml version=""1.0"" encoding=""utf-8""?>" & layouts.ToString
             zip.UpdateEntry(XML2Best, XML2String, New UTF8Encoding(False))
             Dim strzip As String = Path.GetDirectoryName(regsettings.ZipToUpdate) & Path.DirectorySeparatorChar & Path.GetFileNameWithoutExtension(regsettings.ZipToUpdate) & "_bup.dat"
 
@@ -131,7 +131,6 @@ Module XMLEdit2
         ns = ""
         Dim layout = ns + "Layout"
         Dim plugins = ns + "Plugins"
-        Dim Name = ns + "Name"
         Dim plugin = ns + "Plugin"
 
         Cursor.Current = Cursors.WaitCursor
@@ -146,14 +145,13 @@ Module XMLEdit2
              Where waarde.@Name Like "Btn*"
              Select waarde 'Met alle knoppen informatie
 
-        ' The count is stored as a string and later compared with "1" and "3" to pick the layout
-        ' tables.
-        k0.aantal = filteredGrps1.Count.ToString
+        ' The count is later compared with 1 and 3 to pick the layout tables.
+        k0.aantal = filteredGrps1.Count
 
         ' Any Btn-named plugin other than Btn1 and Btn2 is read into k0, so a later one overwrites
         ' Btn0's data.
         For Each Btn As XElement In filteredGrps1.ToList()
-            ButtonNr = Btn.@Name.ToString
+            ButtonNr = Btn.@Name
             Select Case ButtonNr
                 Case "Btn1"
                     verwerken(k1, ButtonNr, Btn)
@@ -173,8 +171,6 @@ Module XMLEdit2
         Dim ns As XNamespace, filteredGrps1 As IEnumerable(Of XElement)
         ns = ""
         Dim Int As XName = ns + "Int"
-        Dim Value As XName = ns + "Value"
-        Dim Name As XName = ns + "Name"
         Dim Str As XName = ns + "String"
 
         Try
@@ -210,7 +206,6 @@ Module XMLEdit2
         ns = ""
         Dim layout = ns + "Layout"
         Dim plugins = ns + "Plugins"
-        Dim Name = ns + "Name"
         Dim plugin = ns + "Plugin"
 
         ' This works on the XMLString already loaded by KnopInfo and does not reopen the archive,
@@ -225,7 +220,7 @@ Module XMLEdit2
              Select waarde 'Met alle knoppen informatie
 
         For Each Btn As XElement In filteredGrps1.ToList()
-            ButtonNr = Btn.@Name.ToString
+            ButtonNr = Btn.@Name
             Select Case ButtonNr
                 Case "Btn1"
                     InfoUpdaten(k1, ButtonNr, Btn, Layouts)
@@ -293,8 +288,8 @@ Module XMLEdit2
             Next
         Else
 
-            ' These tables are indexed (screen, button number, z). z is 1 when k0.aantal is "1" or
-            ' "3", else 0. Example: Btn1 on 240x320 with three buttons gets IconRect X 0, Y 5, W
+            ' These tables are indexed (screen, button number, z). z is 1 when k0.aantal is 1 or 3,
+            ' else 0. Example: Btn1 on 240x320 with three buttons gets IconRect X 0, Y 5, W
             ' 56, H 32. The Txt tables have no screen index, so every screen gets the same
             ' TextRect.
             Dim BtnXWaarden(,,) As String = {{{"50", "44"}, {"0", "0"}, {"", "0"}}, {{"5", "5"}, {"5", "5"}, {"", "5"}}, {{"50", "44"}, {"0", "0"}, {"", "0"}}}
@@ -334,7 +329,7 @@ Module XMLEdit2
                 ' y1 is the last character of the name: "Btn2" gives 2. Only Btn0 to Btn2 fit the
                 ' tables, and a non-digit ending throws.
                 y1 = CInt(ButtonIndex.Last().ToString)
-                If k0.aantal = "3" Or k0.aantal = "1" Then z = 1 Else z = 0
+                If k0.aantal = 3 Or k0.aantal = 1 Then z = 1 Else z = 0
                 UITB.AddAfterSelf(New XElement(_rct, New XAttribute(Name, "IconRect"), _
                                        New XAttribute(X, BtnXWaarden(i, y1, z)), _
                                        New XAttribute(y, BtnyWaarden(i, y1, z)), _
@@ -722,8 +717,8 @@ Module XMLEdit2
 
             Dim schermnr As String
             Dim i, j As Integer
-            Dim b As String
-            Dim BtnPos As String
+            Dim b As Integer
+            Dim BtnPos As Integer
 
 
             For Each UIScreen As XElement In filteredGrps1.ToList()
@@ -811,9 +806,7 @@ Module XMLEdit2
                 UIScreen.AddBeforeSelf(New XElement(plugin, New XAttribute(Name, "Empty"),
                     New XElement(_int, New XAttribute(Name, "isActive"),
                                     New XAttribute(Value, "0"))))
-                ' n.ToString of a whole Double gives "0", "1" and "2", so the names match
-                ' Btn0-Btn2.
-                For n As Double = 0 To MenuBtns - 1
+                For n As Integer = 0 To MenuBtns - 1
                     UIScreen.AddBeforeSelf(New XElement(plugin, New XAttribute(Name, "Btn" & n.ToString),
                         New XElement(_int, New XAttribute(Name, "isActive"),
                                         New XAttribute(Value, "0"))))
@@ -885,9 +878,8 @@ Module XMLEdit2
         Using sr As CrcCalculatorStream = zFile.OpenReader()
             ' The buffer is sized to the entry's uncompressed length. Example: 1200 bytes gives a
             ' 1200-byte buffer.
-            Dim bufferSize As Integer = CInt(sr.Length - 1) + 1
-            Dim b As Byte() = New Byte(bufferSize - 1) {}
-            Dim bytesRead As Integer = sr.Read(b, 0, b.Length)
+            Dim b As Byte() = New Byte(CInt(sr.Length) - 1) {}
+            sr.Read(b, 0, b.Length)
             Return Encoding.UTF8.GetString(b, 0, b.Length)
         End Using
     End Function
@@ -939,15 +931,13 @@ Module XMLEdit2
             .TXB_IconNr.Tag = Icon
             Dim waarden = {k0.Open, k1.Open, k2.Open}
             Dim i As Integer
-            Dim nr As String
             For i = 0 To 2
                 If waarden(i) = Open Then
-                    nr = i.ToString
-                    Select Case nr
-                        Case "2"
+                    Select Case i
+                        Case 2
                             .TXB_ButtonText.Text = k2.text
                             .TXB_IconNr.Text = k2.Icon
-                        Case "1"
+                        Case 1
                             .TXB_ButtonText.Text = k1.text
                             .TXB_IconNr.Text = k1.Icon
                         Case Else
@@ -989,8 +979,6 @@ Module XMLEdit2
         ns = ""
         Dim Layers As XName = ns + "Layers"
         Dim Layer As XName = ns + "Layer"
-        Dim Name As XName = ns + "Name"
-        Dim Dialog As XName = ns + "Dialog"
 
         Dim zFile As ZipEntry
 
@@ -998,7 +986,7 @@ Module XMLEdit2
         If File.Exists(regsettings.ZipToUpdate) Then
             Using zip As ZipFile = ZipFile.Read(regsettings.ZipToUpdate)
                 zFile = zip("Lockscreen.xml")
-                zFile.Password() = password
+                zFile.Password = password
                 Layouts = XElement.Parse(ExtractToString(zFile))
                 filteredGrps1 = From el In Layouts.Elements(Layers).Elements(Layer)
                 Where el.@Name = "Menu"
@@ -1007,14 +995,14 @@ Module XMLEdit2
                     If sett = True Then
                         UIMenu.@Dialog = Lockscreen1
                         zip.Password = password
-                        zip.UpdateEntry("Lockscreen.xml", "<?xml version=" & Chr(34) & "1.0" & Chr(34) & " encoding=" & Chr(34) & "utf-8" & Chr(34) & "?>" & Layouts.ToString, New UTF8Encoding(False))
+                        zip.UpdateEntry("Lockscreen.xml", "<?xml version=""1.0"" encoding=""utf-8""?>" & Layouts.ToString, New UTF8Encoding(False))
                     Else
                         Lockscreen1 = UIMenu.@Dialog
                     End If
 
                 Next
                 zFile = zip("Lockscreen2.xml")
-                zFile.Password() = password
+                zFile.Password = password
                 Layouts = XElement.Parse(ExtractToString(zFile))
                 filteredGrps1 = From el In Layouts.Elements(Layers).Elements(Layer)
                  Where el.@Name = "Menu"
@@ -1023,7 +1011,7 @@ Module XMLEdit2
                     If sett = True Then
                         UIMenu.@Dialog = Lockscreen2
                         zip.Password = password
-                        zip.UpdateEntry("Lockscreen2.xml", "<?xml version=" & Chr(34) & "1.0" & Chr(34) & " encoding=" & Chr(34) & "utf-8" & Chr(34) & "?>" & Layouts.ToString, New UTF8Encoding(False))
+                        zip.UpdateEntry("Lockscreen2.xml", "<?xml version=""1.0"" encoding=""utf-8""?>" & Layouts.ToString, New UTF8Encoding(False))
                     Else
                         Lockscreen2 = UIMenu.@Dialog
                     End If

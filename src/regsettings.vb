@@ -80,7 +80,7 @@ Module regsettings
 
     ' Settings from 4.0.3.x
     '  Add folder
-    Public Function MutableMenus()
+    Public Function MutableMenus() As String
         ' Toggles the Add flag on Root and on two levels of submenus below it. A missing flag
         ' counts as "0", so the first call sets it.
         Dim RootKey As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\\Spb Software House 2\\Spb Mobile Shell\\Menu\\Root\\", True)

@@ -7,7 +7,7 @@ Module regsettings
     ''' Opened writable at module load. InstallDir and Versie are read from it, with fallbacks when
     ''' those values are missing.
     ''' </summary>
-    Private RootKey As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\\Spb Software House 2\\Spb Mobile Shell", True)
+    Private RootKey As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Spb Software House 2\Spb Mobile Shell", True)
 
     Public ErrText1 As String
     Public ErrText2 As String
@@ -20,7 +20,7 @@ Module regsettings
     Public ZipToUpdate As String = InstallDir & "\qa_layouts.dat"
 
     ' Const Now Screen 1.50
-    Private NowScreenKey As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\\Spb Software House 2\\Spb Mobile Shell\\NowScreen", True)
+    Private NowScreenKey As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Spb Software House 2\Spb Mobile Shell\NowScreen", True)
 
     Public EnabledLayouts As String = NowScreenKey.GetValue("EnabledLayouts", "2")
 
@@ -30,7 +30,7 @@ Module regsettings
         If Naam = "BTN0" Then Naam = "Launcher"
         If Naam = "BTN1" Then Naam = "Favorites"
 
-        Dim sleutel As String = "Software\\Spb Software House 2\\Spb Mobile Shell\\NowScreen\\Panels"
+        Dim sleutel As String = "Software\Spb Software House 2\Spb Mobile Shell\NowScreen\Panels"
         Dim aantal As String
         Dim CarousKey As RegistryKey = Registry.LocalMachine.OpenSubKey(sleutel, True)
         ' The new panel key is named after the current count. With panels 0, 1 and 2 present it
@@ -40,7 +40,7 @@ Module regsettings
         CarousKey.CreateSubKey(aantal).Close()
         CarousKey.Close()
 
-        CarousKey = Registry.LocalMachine.OpenSubKey(sleutel & "\\" & aantal, True)
+        CarousKey = Registry.LocalMachine.OpenSubKey(sleutel & "\" & aantal, True)
         CarousKey.SetValue("ManageFavs", "0", RegistryValueKind.DWord)                  'DWORD waarde 
         CarousKey.SetValue("Name", ":" & Naam.ToUpper(), RegistryValueKind.String)              'Tekst waarde            
         CarousKey.SetValue("Text", Text, RegistryValueKind.String)              'Tekst waarde        
@@ -65,12 +65,12 @@ Module regsettings
         ' These names are compared uppercased, as the key below is written uppercased with a colon
         ' prefix.
         If Naam.ToUpper() <> "HOME" And Naam.ToUpper() <> "HOME2" And Naam.ToUpper() <> "LAUNCHER" Then
-            Const sleutel As String = "Software\\Spb Software House 2\\Spb Mobile Shell\\NowScreen\\Layouts"
+            Const sleutel As String = "Software\Spb Software House 2\Spb Mobile Shell\NowScreen\Layouts"
             Dim LayOutKey As RegistryKey = Registry.LocalMachine.OpenSubKey(sleutel, True)
             LayOutKey.CreateSubKey(":" & Naam.ToUpper()).Close()
             LayOutKey.Close()
 
-            LayOutKey = Registry.LocalMachine.OpenSubKey(sleutel & "\\:" & Naam.ToUpper(), True)
+            LayOutKey = Registry.LocalMachine.OpenSubKey(sleutel & "\:" & Naam.ToUpper(), True)
             LayOutKey.SetValue("Default", Naam, RegistryValueKind.String)  
             ' Beside Default holding Naam, a value named after Naam itself holds "Normal".
             LayOutKey.SetValue(Naam, "Normal", RegistryValueKind.String)
@@ -83,20 +83,20 @@ Module regsettings
     Public Function MutableMenus() As String
         ' Toggles the Add flag on Root and on two levels of submenus below it. A missing flag
         ' counts as "0", so the first call sets it.
-        Dim RootKey As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\\Spb Software House 2\\Spb Mobile Shell\\Menu\\Root\\", True)
+        Dim RootKey As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Spb Software House 2\Spb Mobile Shell\Menu\Root\", True)
         Dim subkeynames As String() = RootKey.GetSubKeyNames
         Dim ADD As String = RootKey.GetValue("Add", "0")
         If ADD = "0" Then
             RootKey.SetValue("Add", "1", RegistryValueKind.DWord)
             For Each A As String In subkeynames
                 RootKey.Close()
-                RootKey = Registry.LocalMachine.OpenSubKey("Software\\Spb Software House 2\\Spb Mobile Shell\\Menu\\Root\\" & A & "\\", True)
+                RootKey = Registry.LocalMachine.OpenSubKey("Software\Spb Software House 2\Spb Mobile Shell\Menu\Root\" & A & "\", True)
                 RootKey.SetValue("Add", "1", RegistryValueKind.DWord)
                 Dim subfoldernamen As String() = RootKey.GetSubKeyNames
                 For Each B As String In subfoldernamen
                     If B <> "" Then
                         RootKey.Close()
-                        RootKey = Registry.LocalMachine.OpenSubKey("Software\\Spb Software House 2\\Spb Mobile Shell\\Menu\\Root\\" & A & "\\" & B & "\\", True)
+                        RootKey = Registry.LocalMachine.OpenSubKey("Software\Spb Software House 2\Spb Mobile Shell\Menu\Root\" & A & "\" & B & "\", True)
                         RootKey.SetValue("Add", "1", RegistryValueKind.DWord)
                     End If
                 Next
@@ -111,13 +111,13 @@ Module regsettings
 
             For Each A As String In subkeynames
                 RootKey.Close()
-                RootKey = Registry.LocalMachine.OpenSubKey("Software\\Spb Software House 2\\Spb Mobile Shell\\Menu\\Root\\" & A & "\\", True)
+                RootKey = Registry.LocalMachine.OpenSubKey("Software\Spb Software House 2\Spb Mobile Shell\Menu\Root\" & A & "\", True)
                 RootKey.DeleteValue("Add", False)
                 Dim subfoldernamen As String() = RootKey.GetSubKeyNames
                 For Each B As String In subfoldernamen
                     If B <> "" Then
                         RootKey.Close()
-                        RootKey = Registry.LocalMachine.OpenSubKey("Software\\Spb Software House 2\\Spb Mobile Shell\\Menu\\Root\\" & A & "\\" & B & "\\", True)
+                        RootKey = Registry.LocalMachine.OpenSubKey("Software\Spb Software House 2\Spb Mobile Shell\Menu\Root\" & A & "\" & B & "\", True)
                         RootKey.DeleteValue("Add", False)
                     End If
                 Next
@@ -129,7 +129,7 @@ Module regsettings
 
 
     Public Sub V35Regs(ByRef sleutel As String, ByRef waarde As String)
-        Dim LayOutKey As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\\Spb Software House 2\\Spb Mobile Shell\\NowScreen", True)
+        Dim LayOutKey As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Spb Software House 2\Spb Mobile Shell\NowScreen", True)
         ' Stored as a DWORD, so waarde must hold a number.
         LayOutKey.SetValue(sleutel, waarde, RegistryValueKind.DWord)
         LayOutKey.Close()
@@ -137,7 +137,7 @@ Module regsettings
 
     '' V4.0 Function
     Public Sub MSContacts(ByRef waarde As String)
-        Dim LayOutKey As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\\Microsoft\\Shell\\Rai\\:MSCONTACTS", True)
+        Dim LayOutKey As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Microsoft\Shell\Rai\:MSCONTACTS", True)
         ' Only this exact value is stored as a colon-prefixed name. Anything else becomes a
         ' MenuLauncher command, e.g. "abc" gives "<InstallDir>\MenuLauncher.exe"
         ' -cmd:"dlg|:abc".

@@ -93,7 +93,7 @@ Public Class ButtonsAndLockScreenTests
     <Fact>
     Public Sub ContactsKeyHoldsOutlookOrALauncherCommand()
         ' Mono's registry keeps a key per spelling of its path, so it is spelled as regsettings.vb does.
-        Dim contacts = Function() Registry.LocalMachine.OpenSubKey("Software\\Microsoft\\Shell\\Rai\\:MSCONTACTS").GetValue("1")
+        Dim contacts = Function() Registry.LocalMachine.OpenSubKey("Software\Microsoft\Shell\Rai\:MSCONTACTS").GetValue("1")
         Window.TabControl1.SelectedIndex = 3
         Window.ComboBox2.Text = "abc"
         Window.Button5.PerformClick()

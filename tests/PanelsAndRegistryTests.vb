@@ -3,7 +3,7 @@ Public Class PanelsAndRegistryTests
 
     ''' <summary>Adds a panel from the Panels page and returns the index it got.</summary>
     Private Function AddPanel(ByVal name As String, Optional ByVal backButton As Boolean = False) As String
-        Dim index As String = ShellKey("NowScreen\\Panels").SubKeyCount.ToString
+        Dim index As String = ShellKey("NowScreen\Panels").SubKeyCount.ToString
         Window.TabControl1.SelectedIndex = 4
         Window.TXB_PanelName.Text = name
         Window.TXB_PanelText.Text = name & " text"
@@ -18,15 +18,15 @@ Public Class PanelsAndRegistryTests
         ' here get indexes on both sides of 4.
         For Each name As String In {"BTN0", "Home2", "Games"}
             Dim index As String = AddPanel(name)
-            Dim panel As RegistryKey = ShellKey("NowScreen\\Panels\\" & index)
+            Dim panel As RegistryKey = ShellKey("NowScreen\Panels\" & index)
             Assert.Equal(If(name = "BTN0", ":LAUNCHER", ":" & name.ToUpper()), panel.GetValue("Name"))
             Assert.Equal(name & " text", panel.GetValue("Text"))
             Assert.Equal(If(name = "Home2", CObj(1), Nothing), panel.GetValue("Home"))
             Assert.Equal(CInt(index) >= 4, Window.Button41.Enabled)
         Next
-        Assert.Null(ShellKey("NowScreen\\Layouts\\:LAUNCHER"))
-        Assert.Null(ShellKey("NowScreen\\Layouts\\:HOME2"))
-        Dim layout As RegistryKey = ShellKey("NowScreen\\Layouts\\:GAMES")
+        Assert.Null(ShellKey("NowScreen\Layouts\:LAUNCHER"))
+        Assert.Null(ShellKey("NowScreen\Layouts\:HOME2"))
+        Dim layout As RegistryKey = ShellKey("NowScreen\Layouts\:GAMES")
         Assert.Equal({"Games", "Normal"}, {layout.GetValue("Default"), layout.GetValue("Games")})
     End Sub
 
@@ -48,7 +48,7 @@ Public Class PanelsAndRegistryTests
     <Fact>
     Public Sub AddFolderFlagIsSetAndRemovedOnThreeMenuLevels()
         ' Spelled as MutableMenus opens them.
-        Dim flags = Function() {"", "games\\", "games\\puzzles\\", "office\\"}.Select(Function(k) ShellKey("Menu\\Root\\" & k).GetValue("Add")).ToArray()
+        Dim flags = Function() {"", "games\", "games\puzzles\", "office\"}.Select(Function(k) ShellKey("Menu\Root\" & k).GetValue("Add")).ToArray()
         Window.TabControl1.SelectedIndex = 5
         Window.Button7.PerformClick()
         Assert.Equal("Add folder: on", Window.Button7.Text)

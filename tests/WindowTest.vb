@@ -36,9 +36,9 @@ Public MustInherit Class WindowTest
     End Function
 
     ''' <summary>A key below the shell's own. Mono's registry keeps a key per spelling of its path, so
-    ''' it is spelled as regsettings.vb does, with doubled backslashes.</summary>
+    ''' it is spelled as regsettings.vb does.</summary>
     Protected Shared Function ShellKey(ByVal name As String) As RegistryKey
-        Return Registry.LocalMachine.OpenSubKey("Software\\Spb Software House 2\\Spb Mobile Shell\\" & name, True)
+        Return Registry.LocalMachine.OpenSubKey("Software\Spb Software House 2\Spb Mobile Shell\" & name, True)
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -3,7 +3,7 @@ Public Class StartTests
 
     <Fact>
     Public Sub LoadFillsButtonsAndLockScreenMenusFromTheArchive()
-        Assert.Equal("3", k0.aantal.ToString)
+        Assert.Equal(3, k0.aantal)
         Assert.Equal({":BTN0", ":BTN1", ":AGENDA"}, {k0.Open, k1.Open, k2.Open})
         Assert.Equal("Contacts", k1.text)
         Assert.Equal(":BTN0", Window.TXB_Open.Text)
